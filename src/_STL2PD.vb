@@ -31,6 +31,7 @@ Public Class _STL2PD
         End If
         If Not ReadSTLfile() Then
             General.Files.Readclose()
+            General.Files.Writeclose()
             ProgressBar.Value = 1
         Else
             If Not WriteToMACfile() Then
