@@ -6,9 +6,9 @@ Imports System.threading.thread
 Module General
 
     ''' <summary>
-    ''' This is the working directory at startup, so product.ini is looked up there.
+    ''' This is the program's folder, so product.ini is found whatever the working directory.
     ''' </summary>
-    Public App As String = IO.Directory.GetCurrentDirectory()
+    Public App As String = System.Windows.Forms.Application.StartupPath
     Public arguments() As String
     'Global Data Structure
     Public StlFileName As String

@@ -46,17 +46,19 @@ Public Class _STL2PD
     End Sub
     Private Sub btnStl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStl.Click
 
-        OpenFileDialog1.ShowDialog()
-        txtStlFile.Text = OpenFileDialog1.FileName
-        ' The output name is cleared so the MouseUp handler derives it again from the new STL
-        ' file.
-        txtMacFile.Text = ""
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            txtStlFile.Text = OpenFileDialog1.FileName
+            ' The output name is cleared so the MouseUp handler derives it again from the new STL
+            ' file.
+            txtMacFile.Text = ""
+        End If
 
     End Sub
     Private Sub btnMac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMac.Click
 
-        SaveFileDialog1.ShowDialog()
-        txtMacFile.Text = SaveFileDialog1.FileName
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
+            txtMacFile.Text = SaveFileDialog1.FileName
+        End If
 
     End Sub
     Private Function CheckASCIIorBINARY() As Boolean
@@ -151,7 +153,7 @@ Public Class _STL2PD
     Public Sub Initilize()
         General.LineNumber = 0
         General.Buffer = ""
-        ReDim General.TriangleArray(0)
+        ReDim General.TriangleArray(-1)
         General.NoTriangularFacet = -1
         SelectTranfer()
     End Sub

@@ -33,6 +33,20 @@ Public Class LicenseTests
     End Sub
 
     <Fact>
+    Public Sub StartsFromAnotherWorkingFolder()
+        Dim Start As New ProcessStartInfo("mono", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "STL2PD.exe") & " productkey") With {.UseShellExecute = False, .WorkingDirectory = Path.GetTempPath()}
+        Start.EnvironmentVariables("SSTLM") = General.LicenseServer
+        Dim Program As Process = Process.Start(Start)
+        Dim Request = Server.StandardOutput.ReadLineAsync()
+
+        Dim Checked As Boolean = Request.Wait(20000)
+        Program.Kill()
+
+        Assert.True(Checked)
+        Assert.Equal("CHECKOUT SOFTWARE\STL2PDMS 1152", Request.Result)
+    End Sub
+
+    <Fact>
     Public Sub CheckFailsWhenNoServerAnswers()
         General.LicenseServer = "127.0.0.1:" & FreePort()
 
