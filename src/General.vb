@@ -65,20 +65,20 @@ Module General
 
     'Reformat a string to contain only one blank space between words
     Function ToSingleBlank(ByVal Str As String) As String
-        Dim char_in_word As Char, isNonBlank As Integer, TempStr As String
+        Dim char_in_word As Char, Position As Integer, TempStr As String
         Str = Str.Trim()
-        For isNonBlank = 0 To Str.Length - 1
-            char_in_word = Str.SubString(isNonBlank, 1)
+        For Position = 0 To Str.Length - 1
+            char_in_word = Str.SubString(Position, 1)
             If char_in_word = " " Then
                 TempStr = TempStr & char_in_word
 
                 ' The input is trimmed, so a run of blanks always ends on a non-blank character
                 ' and this loop never reads past the end. Example: "a   b" becomes "a b".
                 While char_in_word = " "
-                    isNonBlank += 1 : char_in_word = Str.SubString(isNonBlank, 1)
+                    Position += 1 : char_in_word = Str.SubString(Position, 1)
                 End While
             End If
-            ' After a blank run, isNonBlank points at the next non-blank character, which is
+            ' After a blank run, Position points at the next non-blank character, which is
             ' appended here.
             TempStr = TempStr & char_in_word
         Next

@@ -56,7 +56,7 @@ Public Class _WriteMac
 
         WriteHeader()
 
-        WriteUints()
+        WriteUnits()
 
         ' An empty array gives an upper bound of -1, so only the header and units are written.
         For I As Integer = 0 To TriangleArray.GetUpperBound(0)
@@ -86,7 +86,7 @@ Public Class _WriteMac
         Return "E " & pos.X & " N " & pos.Y & " U " & pos.Z & " wrt /*"
     End Function
 
-    Sub WriteUints()
+    Sub WriteUnits()
         Write("var !PdmsPreUnits units")
         Write(UnitDesc & "  DISTANCE")
     End Sub

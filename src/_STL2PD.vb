@@ -165,10 +165,9 @@ Public Class _STL2PD
         End If
     End Sub
     ''' <summary>
-    ''' This runs on MouseUp despite its name. It fills the output name only while the box is empty,
-    ''' e.g. "Part.STL" gives "part.mac".
+    ''' It fills the output name only while the box is empty, e.g. "Part.STL" gives "part.mac".
     ''' </summary>
-    Private Sub txtMacFile_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtMacFile.MouseUp
+    Private Sub txtMacFile_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtMacFile.MouseUp
         If txtMacFile.Text = "" Then
             txtMacFile.Text = Replace(txtStlFile.Text.ToLower(), ".stl", ".mac")
         End If
