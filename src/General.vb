@@ -32,7 +32,7 @@ Module General
     Public BinaryStreamReader As BinaryReader
 
     Public TriangleArray(0) As _TriangularLoop
-    Public WriteStreem As FileStream
+    Public WriteStream As FileStream
     Public StreamWrite As StreamWriter
 
     Public Files As _File = New _File

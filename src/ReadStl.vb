@@ -22,8 +22,8 @@ Public Class _File
                 StreamRead = New StreamReader(ReadStream)
             End If
 
-            WriteStreem = New FileStream(MacFileName, FileMode.Create)
-            StreamWrite = New StreamWriter(WriteStreem)
+            WriteStream = New FileStream(MacFileName, FileMode.Create)
+            StreamWrite = New StreamWriter(WriteStream)
         Catch ex As Exception
             Readclose()
             ShowError(ex.Message & vbCrLf & "Convertion Failed.")
@@ -37,7 +37,7 @@ Public Class _File
     End Sub
 
     Public Sub Writeclose()
-        If Not WriteStreem Is Nothing Then WriteStreem.Close()
+        If Not WriteStream Is Nothing Then WriteStream.Close()
     End Sub
 
 End Class

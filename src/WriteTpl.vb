@@ -2,7 +2,7 @@ Public Class _Vertex
     Public V1 As _Points = New _Points
     Public V2 As _Points = New _Points
     Public V3 As _Points = New _Points
-    Private VetexFlag As Short = 0
+    Private VertexFlag As Short = 0
 
     Public Function AssignVertexCoord(ByVal LineInfo As String)
 
@@ -10,16 +10,16 @@ Public Class _Vertex
 
         ' Each call fills the next corner. The flag stops at 2, so a fourth or later call
         ' overwrites V3.
-        If VetexFlag = 0 Then
+        If VertexFlag = 0 Then
             V1.X = Convertion(Convert.ToDouble(Info(1)))
             V1.Y = Convertion(Convert.ToDouble(Info(2)))
             V1.Z = Convertion(Convert.ToDouble(Info(3)))
-            VetexFlag += 1
-        ElseIf VetexFlag = 1 Then
+            VertexFlag += 1
+        ElseIf VertexFlag = 1 Then
             V2.X = Convertion(Convert.ToDouble(Info(1)))
             V2.Y = Convertion(Convert.ToDouble(Info(2)))
             V2.Z = Convertion(Convert.ToDouble(Info(3)))
-            VetexFlag += 1
+            VertexFlag += 1
         Else
             V3.X = Convertion(Convert.ToDouble(Info(1)))
             V3.Y = Convertion(Convert.ToDouble(Info(2)))
@@ -74,7 +74,7 @@ Public Class _WriteMac
         Next
 
         StreamWrite.Close()
-        WriteStreem.Close()
+        WriteStream.Close()
 
     End Function
 

@@ -24,7 +24,7 @@ Public Class _STL2PD
         End If
         ' This must come after validation and before reading. It resets the line number and buffer
         ' shown in read errors.
-        Initilize()
+        Initialize()
         If Not CheckASCIIorBINARY() Then
             ProgressBar.Value = 1
             Exit Sub
@@ -150,14 +150,14 @@ Public Class _STL2PD
             General.UnitDesc = "IN"
         End If
     End Sub
-    Public Sub Initilize()
+    Public Sub Initialize()
         General.LineNumber = 0
         General.Buffer = ""
         ReDim General.TriangleArray(-1)
         General.NoTriangularFacet = -1
-        SelectTranfer()
+        SelectTransfer()
     End Sub
-    Public Sub SelectTranfer()
+    Public Sub SelectTransfer()
         If rbtnEquip.Checked Then
             General.TransferType = "EQUIP"
         Else
